@@ -1,7 +1,6 @@
 Imports System.Reflection
 Imports System.Text.RegularExpressions
 Imports Matrox.ActiveMIL
-Imports MDigProcess
 Imports Xunit
 
 ''' <summary>Drives frmExample as its Sub Main does: the form shown, Next pressed as Enter presses
