@@ -1,4 +1,4 @@
-''' <summary>Steps that frmExample shares with the other examples' forms.</summary>
+''' <summary>Helpers that frmExample's steps call.</summary>
 Module ExampleHelpers
 
     ''' <summary>Gives image the digitizer's scaled size and allocates it, fits the display to the
