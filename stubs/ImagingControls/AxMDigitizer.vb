@@ -75,7 +75,7 @@ Namespace AxMatrox.ActiveMIL
         End Sub
     End Class
 
-    ''' <summary>Grabs frame after frame into the leading images of the array that Process gets, in turn.</summary>
+    ''' <summary>Grabs frame after frame into each image of the array that Process gets, in turn.</summary>
     Public Class DigitizerMultipleBuffering
         Private ReadOnly Camera As Timer
         Private ReadOnly Clock As New Stopwatch()
@@ -94,9 +94,10 @@ Namespace AxMatrox.ActiveMIL
             End Get
         End Property
 
-        ''' <summary>Starts processing into the images before the first Nothing slot.</summary>
+        ''' <summary>Starts processing into every image of the array, which must all be allocated.</summary>
         Public Sub Process(ByVal operation As DigOperationConstants, ByVal images As IImage())
-            Me.Images = images.TakeWhile(Function(image) image IsNot Nothing).Cast(Of AxMImage)().ToArray()
+            If images.Length = 0 OrElse images.Contains(Nothing) Then Throw New ArgumentException("Every image to process must be allocated.", NameOf(images))
+            Me.Images = images.Cast(Of AxMImage)().ToArray()
             _NumberOfFrameProcessed = 0
             Clock.Restart()
             Camera.Start()
