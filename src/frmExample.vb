@@ -107,7 +107,7 @@ Partial Public Class frmExample
                 ProcessingInProgress = True
 
                 ' Start multiple buffering processing
-                Digitizer.MultipleBuffering.Process(CType(2, Matrox.ActiveMIL.DigOperationConstants), ProcessImages.Take(MaxBufferingCount).ToArray())
+                Digitizer.MultipleBuffering.Process(Matrox.ActiveMIL.DigOperationConstants.digStart, ProcessImages.Take(MaxBufferingCount).ToArray())
                 lblComment.Text = "Processing in progress." + ControlChars.CrLf _
                                 + "Click <Next> or press <Enter> to stop." + ControlChars.CrLf
 
